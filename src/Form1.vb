@@ -2,9 +2,9 @@ Imports System.IO.Compression
 
 Public Class Form1
     Dim FTPFocusPath = "Focus.exe"
-    Dim localFocusPath As String = "c:\focus\"
-    Dim localConfigPath As String = "c:\focus\config\"
-    Dim localImagesPath As String = "c:\focus\images\"
+    Dim localFocusPath As String = IO.Path.GetFullPath("c:/focus/")
+    Dim localConfigPath As String = IO.Path.GetFullPath("c:/focus/config/")
+    Dim localImagesPath As String = IO.Path.GetFullPath("c:/focus/images/")
 
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
@@ -37,7 +37,7 @@ Public Class Form1
 
     Sub WriteLog(Text)
         Try
-            My.Computer.FileSystem.WriteAllText("KBFocusDemo.Log", Now & " - " & Text & vbNewLine, True)
+            My.Computer.FileSystem.WriteAllText("KBFocusDemo.log", Now & " - " & Text.ToString() & vbNewLine, True)
         Catch ex As Exception
         End Try
     End Sub
@@ -62,7 +62,7 @@ Public Class Form1
 
             WriteLog("Completing Focus folder build")
             'Runs Focus.exe to complete the install.
-            Process.Start("C:\Focus\Focus.exe", " -pc:\focus -b -create -ch -tc")
+            Process.Start(localFocusPath & "Focus.exe", " -pc:\focus -b -create -ch -tc")
             WriteLog("Completing Focus folder build complete")
 
             dlimages() 'download demo images list/setup
@@ -94,8 +94,8 @@ Public Class Form1
         Try
             KillProc("Focus.exe")
 
-            If My.Computer.FileSystem.DirectoryExists("c:\focus") Then
-                My.Computer.FileSystem.DeleteDirectory("c:\focus", FileIO.DeleteDirectoryOption.DeleteAllContents)
+            If My.Computer.FileSystem.DirectoryExists(localFocusPath) Then
+                My.Computer.FileSystem.DeleteDirectory(localFocusPath, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
             MsgBox("Focus Demo have been removed.  Please run the installer again to re-install the Focus Demo")
@@ -227,13 +227,13 @@ Public Class Form1
 
 
             ' 'Clears config dir
-            If My.Computer.FileSystem.DirectoryExists("c:\focus\config") = True Then
-                My.Computer.FileSystem.DeleteDirectory("c:\focus\config", FileIO.DeleteDirectoryOption.DeleteAllContents)
+            If My.Computer.FileSystem.DirectoryExists(localConfigPath) = True Then
+                My.Computer.FileSystem.DeleteDirectory(localConfigPath, FileIO.DeleteDirectoryOption.DeleteAllContents)
             End If
 
             ' 'Creates Focus configuration folder 
-            If My.Computer.FileSystem.DirectoryExists("c:\focus\config") = False Then
-                My.Computer.FileSystem.CreateDirectory("c:\focus\config")
+            If My.Computer.FileSystem.DirectoryExists(localConfigPath) = False Then
+                My.Computer.FileSystem.CreateDirectory(localConfigPath)
             End If
 
             'DOWNLOAD THE BRAND SELECTED FROM THE LIST ON THE MAIN FORM
@@ -241,7 +241,7 @@ Public Class Form1
 
             dlconfig(BrandList.SelectedItem)
 
-            If My.Computer.FileSystem.FileExists("C:\Focus\Focus.exe") = False Then
+            If My.Computer.FileSystem.FileExists(localFocusPath & "Focus.exe") = False Then
                 Dim dlfocus = "Focus.zip"
                 dlfile(dlfocus)
 
@@ -250,11 +250,11 @@ Public Class Form1
             End If
 
             'Runs Focus.exe to complete the install.
-            Dim FocusSetup = Process.Start("C:\Focus\Focus.exe", " -pc:\focus -b -create -ch -tc")
+            Dim FocusSetup = Process.Start(localFocusPath & "Focus.exe", " -pc:\focus -b -create -ch -tc")
             FocusSetup.WaitForExit()
 
             'Runs Focus
-            Dim Focus = Process.Start("C:\Focus\Focus.exe", " -pc:\focus -b")
+            Dim Focus = Process.Start(localFocusPath & "Focus.exe", " -pc:\focus -b")
             Focus.WaitForExit()
 
             Me.Close()
@@ -273,8 +273,8 @@ Public Class Form1
         Try
             KillProc("Focus.exe")
 
-            If My.Computer.FileSystem.FileExists("C:\Focus\Focus.exe") = True Then
-                My.Computer.FileSystem.DeleteFile("C:\Focus\Focus.exe")
+            If My.Computer.FileSystem.FileExists(localFocusPath & "Focus.exe") = True Then
+                My.Computer.FileSystem.DeleteFile(localFocusPath & "Focus.exe")
             End If
 
             Dim dlfocus = "Focus.zip"
