@@ -66,11 +66,12 @@ Public Class Form1
             WriteLog("Completing Focus folder build complete")
 
             dlimages() 'download demo images list/setup
+
+            MsgBox("Focus Demo has been installed.  Please select a brand to start the demo.")
         Catch ex As Exception
             WriteLog(ex)
+            MsgBox("Focus Demo could not be installed.  Please delete the Focus Demo and run the installer again.")
         End Try
-
-        MsgBox("Focus Demo has been installed.  Please select a brand to start the demo.")
     End Sub
 
     Private Sub dlfile(FN)
@@ -198,7 +199,7 @@ Public Class Form1
 
         Catch ex As Exception
             WriteLog(ex)
-
+            Throw
         End Try
     End Sub
 
@@ -217,6 +218,7 @@ Public Class Form1
             WriteLog("Downloading demoimages.zip complete")
         Catch ex As Exception
             WriteLog(ex)
+            Throw
         End Try
     End Sub
 
@@ -260,6 +262,8 @@ Public Class Form1
             Me.Close()
         Catch ex As Exception
             WriteLog(ex)
+            Me.WindowState = FormWindowState.Normal
+            MsgBox("Focus Demo could not be started.")
         End Try
     End Sub
 

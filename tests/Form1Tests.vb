@@ -21,6 +21,18 @@ Public Class Form1Tests
         form.Close()
     End Sub
 
+    <Theory, InlineData("default.zip"), InlineData("demoimages.zip")>
+    Sub FirstStartWhoseDownloadFailsSaysTheDemoIsNotInstalled(missing As String)
+        IO.File.Move(FormJob.Served(missing), FormJob.Served(missing) & ".away")
+        Try
+            Dim job As New FormJob(DialogResult.Yes, DialogResult.OK)
+            job.Show().Close()
+            Assert.Equal({"Would you like to install the Focus Demo?", "Focus Demo could not be installed.  Please delete the Focus Demo and run the installer again."}, job.Asked)
+        Finally
+            IO.File.Move(FormJob.Served(missing) & ".away", FormJob.Served(missing))
+        End Try
+    End Sub
+
     <Fact>
     Sub PickingABrandLeavesOnlyItsConfigAndRunsFocus()
         Dim job As New FormJob()
