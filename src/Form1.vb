@@ -83,9 +83,9 @@ Public Class Form1
 
     Private Sub KillProc(ByVal app_exe As String) 'terminates every running instance of the given program
         Try
-            Dim myParentProcess
-            For Each myParentProcess In GetObject("winmgmts:").ExecQuery("Select Name from Win32_Process Where Name = '" & Replace(Replace(app_exe, "\", "\\"), "'", "\'") & "'")
-                myParentProcess.Terminate()
+            Dim myProcess
+            For Each myProcess In GetObject("winmgmts:").ExecQuery("Select Name from Win32_Process Where Name = '" & Replace(Replace(app_exe, "\", "\\"), "'", "\'") & "'")
+                myProcess.Terminate()
             Next
         Catch ex As Exception
             WriteLog(ex)
